@@ -31,8 +31,6 @@ Public Class Form1
                 ReDim a(maxname - 1)
                 Dim strvalue As String
                 Dim Parts
-                ' This loop reuses currentname, so afterwards it no longer points at the shown
-                ' entry until NextName runs.
                 For currentname = 0 To maxname - 1
                     strvalue = Lines.GetValue(currentname).ToString
                     Parts = strvalue.Split(";")
@@ -190,7 +188,7 @@ Public Class Form1
         ToolTip1.InitialDelay = 0
         ToolTip1.ReshowDelay = 0
         ' Without a loaded list the array holds no valid entries, so no name is drawn.
-        If Not bInvalidFile Then : NextName() : End If
+        If Not bInvalidFile Then : NextName() : previousname = currentname : End If
     End Sub
 #End Region
 
