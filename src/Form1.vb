@@ -41,7 +41,7 @@ Public Class Form1
                     a(currentname).iCorrect = Parts(2)
                     a(currentname).bDontshow = Parts(3)
                 Next
-                bInvalidFile = False
+                bInvalidFile = (maxname = 0)
             Catch ex As Exception
                 MsgBox(ex.Message)
             End Try
@@ -61,7 +61,7 @@ Public Class Form1
                         a(currentname).bDontshow = False
                         a(currentname).iCorrect = 0
                     Next
-                    bInvalidFile = False
+                    bInvalidFile = (maxname = 0)
                 Catch ex As Exception
                     MsgBox(ex.Message)
                 End Try
@@ -112,11 +112,11 @@ Public Class Form1
             NotOK = True
             currentname = rr.Next(maxname)
             If a(currentname).bDontshow Then : NotOK = False : End If
-            ' A hidden entry is redrawn without using a retry; an entry already answered correctly
-            ' uses one of maxretry retries, so after five such draws the last drawn entry is shown
-            ' anyway.
-            If a(currentname).iCorrect > 0 Then : NotOK = False : iRetry -= 1 : End If
-        Loop Until NotOK Or iRetry = 0
+            ' A hidden entry is redrawn without using a retry, unless every entry is hidden; a shown
+            ' entry already answered correctly uses one of maxretry retries, so after five such
+            ' draws the last drawn entry is shown anyway.
+            If a(currentname).iCorrect > 0 And Not a(currentname).bDontshow Then : NotOK = False : iRetry -= 1 : End If
+        Loop Until NotOK Or iRetry = 0 Or Array.TrueForAll(a, Function(p) p.bDontshow)
         lbl_Hint.Text = a(currentname).sName
         pic.ImageLocation = a(currentname).sImageSource
         button.Image = Nothing
@@ -133,7 +133,7 @@ Public Class Form1
 
 #Region "Events"
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        SaveListFile()
+        If Not bInvalidFile Then SaveListFile()
     End Sub
 
     Private Sub Form1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
@@ -144,7 +144,7 @@ Public Class Form1
             ' Escape is only suppressed here; the form closes on KeyUp.
             e.SuppressKeyPress = True
         End If
-        If e.KeyCode = Keys.Enter Then
+        If e.KeyCode = Keys.Enter And Not bInvalidFile Then
             If Not bCorrect Then
                 ' Enter on an empty entry skips to the next name.
                 If txt_Entry.Text = "" Then
@@ -164,6 +164,7 @@ Public Class Form1
             lbl_Hint.Visible = False
             Exit Sub
         End If
+        If bInvalidFile And e.KeyCode <> Keys.Escape Then Exit Sub
         If e.KeyCode = Keys.PageDown Then : NextName() : Exit Sub : End If
         ' The mark and entry text of the current name stay as they are.
         If e.KeyCode = Keys.PageUp Then : SetName(previousname) : Exit Sub : End If

@@ -72,6 +72,16 @@ Public Class FormTests
 
         File.Delete(sList)
         Assert.EndsWith("list.txt' not found.", Answer("OK", Sub() f = Start()))
+        Press(f, Keys.Delete)
+        Assert.Null(f.pic.ImageLocation)
+        ' Nothing was loaded, so closing neither asks to save nor writes userlist.txt.
+        Assert.Null(Answer("Yes", AddressOf f.Close))
+        Assert.False(File.Exists(sUserList))
+
+        File.WriteAllText(sList, "")
+        f = Start()
+        Press(f, Keys.PageDown)
+        Press(f, Keys.Enter)
         Assert.Null(f.pic.ImageLocation)
     End Sub
 
@@ -116,11 +126,17 @@ Public Class FormTests
     Public Sub DelHidesThePersonForGood()
         Dim f = Start("Anna;pictures/anna.png", "Ben;pictures/ben.png")
         Dim hidden = f.lbl_Hint.Text
+        f.txt_Entry.Text = hidden
+        Press(f, Keys.Enter)
         Press(f, Keys.Delete)
+        f.txt_Entry.Text = f.lbl_Hint.Text
+        Press(f, Keys.Enter)
         For i = 1 To 20
             Assert.NotEqual(hidden, f.lbl_Hint.Text)
             Press(f, Keys.PageDown)
         Next
+        ' With every person hidden the draw still ends.
+        Press(f, Keys.Delete)
     End Sub
 
     <Fact>
