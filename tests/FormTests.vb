@@ -80,7 +80,6 @@ Public Class FormTests
 
         File.WriteAllText(sList, "")
         f = Start()
-        Press(f, Keys.PageDown)
         Press(f, Keys.Enter)
         Assert.Null(f.pic.ImageLocation)
     End Sub
