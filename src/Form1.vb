@@ -105,18 +105,18 @@ Public Class Form1
     Private Sub NextName()
         ' Only one step back is kept, so repeated PgUp keeps returning to the same entry.
         previousname = currentname
-        Dim NotOK As Boolean
+        Dim bOK As Boolean
         Dim iRetry As Integer
         iRetry = maxretry
         Do
-            NotOK = True
+            bOK = True
             currentname = rr.Next(maxname)
-            If a(currentname).bDontshow Then : NotOK = False : End If
+            If a(currentname).bDontshow Then : bOK = False : End If
             ' A hidden entry is redrawn without using a retry, unless every entry is hidden; a shown
             ' entry already answered correctly uses one of maxretry retries, so after five such
             ' draws the last drawn entry is shown anyway.
-            If a(currentname).iCorrect > 0 And Not a(currentname).bDontshow Then : NotOK = False : iRetry -= 1 : End If
-        Loop Until NotOK Or iRetry = 0 Or Array.TrueForAll(a, Function(p) p.bDontshow)
+            If a(currentname).iCorrect > 0 And Not a(currentname).bDontshow Then : bOK = False : iRetry -= 1 : End If
+        Loop Until bOK Or iRetry = 0 Or Array.TrueForAll(a, Function(p) p.bDontshow)
         lbl_Hint.Text = a(currentname).sName
         pic.ImageLocation = a(currentname).sImageSource
         button.Image = Nothing
