@@ -27,13 +27,11 @@ Public Class Form1
                 ' Encoding 0 is the system default code page, and reading and writing both use it
                 ' so names round-trip unchanged.
                 Dim Lines = System.IO.File.ReadAllLines(sUserListfile, System.Text.Encoding.GetEncoding(0))
-                maxname = Lines.GetLength(0)
+                maxname = Lines.Length
                 ReDim a(maxname - 1)
-                Dim strvalue As String
                 Dim Parts
                 For currentname = 0 To maxname - 1
-                    strvalue = Lines.GetValue(currentname).ToString
-                    Parts = strvalue.Split(";")
+                    Parts = Lines(currentname).Split(";")
                     a(currentname).sName = Parts(0)
                     a(currentname).sImageSource = Parts(1)
                     ' Each user line is name;image;count;True/False, matching what SaveListFile
@@ -49,13 +47,11 @@ Public Class Form1
             If System.IO.File.Exists(sBaseListfile) Then
                 Try
                     Dim Lines = System.IO.File.ReadAllLines(sBaseListfile, System.Text.Encoding.GetEncoding(0))
-                    maxname = Lines.GetLength(0)
+                    maxname = Lines.Length
                     ReDim a(maxname - 1)
-                    Dim strvalue As String
                     Dim Parts
                     For currentname = 0 To maxname - 1
-                        strvalue = Lines.GetValue(currentname).ToString
-                        Parts = strvalue.Split(";")
+                        Parts = Lines(currentname).Split(";")
                         a(currentname).sName = Parts(0)
                         a(currentname).sImageSource = Parts(1)
                         a(currentname).bDontshow = False
