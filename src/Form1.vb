@@ -68,9 +68,7 @@ Public Class Form1
     End Sub
 
     Private Sub SaveListFile()
-        Dim result As MsgBoxResult
-        result = MsgBox("Save Status?", MsgBoxStyle.YesNo)
-        If result = MsgBoxResult.Yes Then
+        If MsgBox("Save Status?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Try
                 Dim s(maxname - 1) As String
                 For currentname = 0 To maxname - 1
@@ -84,10 +82,8 @@ Public Class Form1
     End Sub
 
     Private Sub CheckEntry()
-        Dim Result As Integer
         ' The comparison ignores case.
-        Result = StrComp(a(currentname).sName, txt_Entry.Text, vbTextCompare)
-        If Result = 0 Then
+        If StrComp(a(currentname).sName, txt_Entry.Text, vbTextCompare) = 0 Then
             button.Image = img.Images(0)
             ' Setting bCorrect makes the next Enter move on instead of checking again, so one
             ' answer counts only once.
